@@ -1,0 +1,7 @@
+#!/bin/sh
+# Builds the site and serves it at http://127.0.0.1:8080/: Mono's FastCGI server behind nginx.
+set -e
+root=$(cd "$(dirname "$0")" && pwd)
+dotnet build "$root/src"
+fastcgi-mono-server4 /applications=/:"$root/src" /socket=tcp:127.0.0.1:9000 &
+exec nginx -p "$root" -c nginx.conf
