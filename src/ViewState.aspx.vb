@@ -55,9 +55,11 @@ Public Class ViewState
     End Sub
 
     Private Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Unload
-        ' Application state is shared by all visitors. This runs on every request, including ones
-        ' without a click.
-        Application.Item("Uname") = mstrUname
+        ' Application state is shared by all visitors. This runs on every request, so only a click,
+        ' which sets the name, stores it.
+        If Not (IsNothing(mstrUname)) Then
+            Application.Item("Uname") = mstrUname
+        End If
     End Sub
 
 End Class
