@@ -38,7 +38,7 @@ Public Class [Global]
     End Sub
 
     Public Sub Application_AuthenticateRequest(ByVal sender As Object, ByVal e As EventArgs)
-        ' Fires upon attempting to authenticate the use
+        ' Fires upon attempting to authenticate the user
     End Sub
 
     Public Sub Application_Error(ByVal sender As Object, ByVal e As EventArgs)
